@@ -36,9 +36,11 @@ Partial Public Class frmConfig
 
         strKeyPath = "SOFTWARE\Bentley\Installed_Products"
         ' EnumKey fills arrSubKeys with the subkey names only. Values are read per subkey below.
+        ' A missing key is reported by the result alone and leaves arrSubKeys Nothing, so the loop
+        ' then runs over no names and the missing-software message follows.
         objRegistry.EnumKey(HKEY_LOCAL_MACHINE, strKeyPath, arrSubKeys)
 
-        For Each objItem In arrSubKeys
+        For Each objItem In If(arrSubKeys, {})
             ' Resume Next is scoped to one subkey at a time, so a subkey missing one of these
             ' values does not stop the scan of the rest.
             On Error Resume Next
@@ -211,8 +213,9 @@ Partial Public Class frmConfig
         ' The Wow6432Node key is the 32-bit registry view. Its subkeys carry only PathName, with
         ' the series embedded in the path text.
         strKeyPath = "SOFTWARE\Wow6432Node\Bentley\GEOPAK"
-        ' If enumeration raises, control jumps to NOKEY1 and skips the whole loop, leaving every
-        ' strProgramPathGK variable unread.
+        ' If enumeration raises, control jumps to NOKEY1. A missing key is reported by the result
+        ' alone and leaves arrSubKeys2 Nothing, so the loop runs over no names. Either way every
+        ' strProgramPathGK variable is left unread.
         On Error GoTo NOKEY1
         objRegistry.EnumKey(HKEY_LOCAL_MACHINE, strKeyPath, arrSubKeys2)
         On Error GoTo 0
@@ -221,7 +224,7 @@ Partial Public Class frmConfig
         On Error GoTo -1
 
         Dim objitem2 As Object
-        For Each objitem2 In arrSubKeys2
+        For Each objitem2 In If(arrSubKeys2, {})
             strValueName5 = "PathName"
             On Error Resume Next
             objRegistry.GetStringValue _

@@ -17,8 +17,7 @@ End Module
 
 ''' <summary>
 ''' Returns 0 on success. Where the key or value is missing it returns WMI's non-zero result
-''' and, as WMI does, sets the out value to Null (DBNull), which a caller cannot take as an array
-''' or a string.
+''' and leaves the out value as it was.
 ''' </summary>
 Public Class StdRegProv
 
@@ -29,7 +28,7 @@ Public Class StdRegProv
 
     Public Function EnumKey(ByVal hDefKey As Integer, ByVal sSubKeyName As String, ByRef sNames As Object) As Integer
         Using key As RegistryKey = OpenKey(hDefKey, sSubKeyName)
-            If key Is Nothing Then sNames = DBNull.Value : Return 2
+            If key Is Nothing Then Return 2
             sNames = key.GetSubKeyNames().Cast(Of Object)().ToArray()
         End Using
         Return 0
@@ -38,8 +37,8 @@ Public Class StdRegProv
     Public Function GetStringValue(ByVal hDefKey As Integer, ByVal sSubKeyName As String, ByVal sValueName As String, ByRef sValue As Object) As Integer
         Using key As RegistryKey = OpenKey(hDefKey, sSubKeyName)
             Dim value As Object = If(key Is Nothing, Nothing, key.GetValue(sValueName))
-            sValue = If(value Is Nothing, DBNull.Value, CStr(value))
             If value Is Nothing Then Return If(key Is Nothing, 2, 1)
+            sValue = CStr(value)
         End Using
         Return 0
     End Function

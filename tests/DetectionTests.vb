@@ -18,9 +18,13 @@ Public Class DetectionTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Start_WithNoInstalledProduct_SaysSoAndCloses()
-        Register("MicroStation V8i (SELECTseries 3)", "MS3", installed:=False)
+    ' Without the products key, or without the 32-bit GEOPAK key, enumeration fails by its
+    ' result alone; the load goes on to the message.
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Start_WithNoInstalledProduct_SaysSoAndCloses(ByVal productsKey As Boolean)
+        If productsKey Then Register("MicroStation V8i (SELECTseries 3)", "MS3", installed:=False)
 
         Using dialogs As New Dialogs(Nothing)
             Dim form As frmConfig = OpenForm()
