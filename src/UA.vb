@@ -118,7 +118,7 @@ lbl_Error:
     Public Function WriteReg(ByVal sKey As String, ByVal strValueName As String, ByVal strValue As String) As String
 
         With My.Computer.Registry
-            .CurrentUser.CreateSubKey(sKey)
+            .CurrentUser.CreateSubKey(sKey).Close()
             .SetValue("HKEY_CURRENT_USER" & "\" & sKey, strValueName, strValue)
         End With
 
@@ -149,6 +149,7 @@ lbl_Error:
         tempValue = ""
         Dim frm As New frmGA
         frm.ShowDialog(frmConfig)
+        frm.Dispose()
 
         If tempValue = "6" Then
             PromptAllowTracking = "6"

@@ -184,7 +184,9 @@ Partial Public Class frmConfig
             ' The comparison ignores case. Both values end in a backslash when the text box was
             ' filled by getNORVERIO_USER, so "C:\X\" and "c:\x\" match.
             If UCase(strHOMEV8i) = UCase(txtNORVERIO_USER.Text) Then
+                strHOMEV8i = ""
                 txtHOMEV8i.Text = ""
+                bProceed = False
                 Beep()
                 MsgBox("The User Preference File location for V8iSTD cannot be the same as ODOTcadd")
             Else

@@ -726,7 +726,7 @@ Partial Public Class frmConfig
         'writing the data
         Try
             ' The constructor replaces any existing file at this path. A failure anywhere in the
-            ' write shows one message and the copies below still run.
+            ' write shows one message and ends the configuration before the copies below.
             Using writer As System.IO.StreamWriter = New System.IO.StreamWriter(strODOTclientConfigFilePath)
                 writer.WriteLine("#----------------------------------------------------------------------")
                 writer.WriteLine("# NorleLor Site Configuration Redirect")
@@ -815,6 +815,7 @@ Partial Public Class frmConfig
 
         Catch ex As Exception
             MsgBox("Error writing the redirect file: " & strODOTclientConfigFilePath)
+            Exit Sub
         End Try
 
         'copy the configuration file there

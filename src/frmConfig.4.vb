@@ -52,12 +52,10 @@ Partial Public Class frmConfig
             Dim batFile As String = My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat"
             If My.Computer.FileSystem.FileExists(batFile) Then
                 Dim argument As String = "NETWORK"
-                System.Diagnostics.Process.Start(My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat", argument)
+                System.Diagnostics.Process.Start(My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat", argument).WaitForExit()
             End If
-            ' Process.Start returns without waiting for the script. The folder checks below run
-            ' after a fixed one-second pause whether or not the script has finished. This pause
-            ' also holds up the UI thread.
-            System.Threading.Thread.Sleep(1000)
+            ' The folder checks below run once the script has finished making the folders. The
+            ' wait holds up the UI thread while the script runs.
             'ODOTCADD_USER
             If binMicroStationSS3 = True And binGEOPAKSS3 = True Or binPowerGEOPAKSS3 = True Then
                 ' And binds tighter than Or, so this branch runs for (SS3 MicroStation and SS3
@@ -136,9 +134,8 @@ Partial Public Class frmConfig
             Dim batFile As String = My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat"
             If My.Computer.FileSystem.FileExists(batFile) Then
                 Dim argument As String = "LOCAL"
-                System.Diagnostics.Process.Start(My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat", argument)
+                System.Diagnostics.Process.Start(My.Settings.strODOTcadd + "Local\CreateConfigFolders.bat", argument).WaitForExit()
             End If
-            System.Threading.Thread.Sleep(1000)
             'ODOTCADD_USER
             If binMicroStationSS3 = True And binGEOPAKSS3 = True Or binPowerGEOPAKSS3 = True Then
                 If My.Computer.FileSystem.DirectoryExists("C:\ODOTcadd_User") Then
