@@ -35,11 +35,7 @@ Module GlobalVariables
     Public strProgramNameMS2 As String
     Public strProgramNameMS3 As String
     Public strProgramNameMS4 As String
-    ''' <summary>
-    ''' Visual Basic names are not case-sensitive, so StrProgramNameMS10 and strProgramNameMS10
-    ''' refer to this same member.
-    ''' </summary>
-    Public StrProgramNameMS10 As String
+    Public strProgramNameMS10 As String
 
     Public strPathPG2 As String
     Public strPathPG3 As String
@@ -50,10 +46,7 @@ Module GlobalVariables
     Public strWSPathPG2 As String
     Public strWSPathPG3 As String
     Public strWSPathPG4 As String
-    ''' <summary>
-    ''' strWsPathPG10 and strWSPathPG10 are one name here, because Visual Basic ignores case.
-    ''' </summary>
-    Public strWsPathPG10 As String
+    Public strWSPathPG10 As String
 
     Public strProgramPathPG2 As String
     Public strProgramPathPG3 As String

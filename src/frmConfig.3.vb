@@ -67,7 +67,7 @@ Partial Public Class frmConfig
             shortcutMessage = shortcutMessage & strProgramNameMS4 & vbNewLine
         End If
         If binMicroStationSS10 = True Then
-            shortcutMessage = shortcutMessage & StrProgramNameMS10 & vbNewLine
+            shortcutMessage = shortcutMessage & strProgramNameMS10 & vbNewLine
         End If
 
         If binGEOPAKSS2 = True Then
@@ -203,7 +203,7 @@ Partial Public Class frmConfig
 
         If binPowerGEOPAKSS10 = True Then
             'look in the PG10 standards folder for config files
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(strWsPathPG10 & "\Standards\", FileIO.SearchOption.SearchTopLevelOnly, "z_NORVERIO_redirect*.cfg")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(strWSPathPG10 & "\Standards\", FileIO.SearchOption.SearchTopLevelOnly, "z_NORVERIO_redirect*.cfg")
                 Try
                     My.Computer.FileSystem.DeleteFile(foundFile)
                 Catch ex As Exception
@@ -277,8 +277,8 @@ Partial Public Class frmConfig
             If My.Computer.FileSystem.FileExists(strWSPathPG4 & "\Standards\" & "V8iODOTstandards.cfg") = True Then
                 My.Computer.FileSystem.DeleteFile(strWSPathPG4 & "\Standards\" & "V8iODOTstandards.cfg")
             End If
-            If My.Computer.FileSystem.FileExists(strWsPathPG10 & "\Standards\" & "V8iODOTstandards.cfg") = True Then
-                My.Computer.FileSystem.DeleteFile(strWsPathPG10 & "\Standards\" & "V8iODOTstandards.cfg")
+            If My.Computer.FileSystem.FileExists(strWSPathPG10 & "\Standards\" & "V8iODOTstandards.cfg") = True Then
+                My.Computer.FileSystem.DeleteFile(strWSPathPG10 & "\Standards\" & "V8iODOTstandards.cfg")
             End If
 
 
@@ -310,8 +310,8 @@ Partial Public Class frmConfig
             If My.Computer.FileSystem.FileExists(strWSPathPG4 & "\Standards\" & "V8iODOTstandardsSS3.cfg") = True Then
                 My.Computer.FileSystem.DeleteFile(strWSPathPG4 & "\Standards\" & "V8iODOTstandardsSS3.cfg")
             End If
-            If My.Computer.FileSystem.FileExists(strWsPathPG10 & "\Standards\" & "V8iODOTstandardsSS3.cfg") = True Then
-                My.Computer.FileSystem.DeleteFile(strWsPathPG10 & "\Standards\" & "V8iODOTstandardsSS3.cfg")
+            If My.Computer.FileSystem.FileExists(strWSPathPG10 & "\Standards\" & "V8iODOTstandardsSS3.cfg") = True Then
+                My.Computer.FileSystem.DeleteFile(strWSPathPG10 & "\Standards\" & "V8iODOTstandardsSS3.cfg")
             End If
         End If
 
@@ -512,7 +512,7 @@ Partial Public Class frmConfig
                 MSObjectShortCut = MSObject.CreateShortcut(My.Computer.FileSystem.SpecialDirectories.Desktop & "\ODOTcadd MicroStation SS10.lnk")
                 MSObjectShortCut.targetpath = strPathMS10
                 MSObjectShortCut.WorkingDirectory = strProgramPathMS10
-                MSObjectShortCut.Description = "ODOTcadd " & StrProgramNameMS10
+                MSObjectShortCut.Description = "ODOTcadd " & strProgramNameMS10
                 MSObjectShortCut.Arguments = ("-wsODOTcadd=1")
                 MSObjectShortCut.save()
 
@@ -520,7 +520,7 @@ Partial Public Class frmConfig
                 MSObjectShortCut = MSObject.CreateShortcut(My.Computer.FileSystem.SpecialDirectories.Desktop & "\ODOTv8istd MicroStation SS10.lnk")
                 MSObjectShortCut.targetpath = strPathMS10
                 MSObjectShortCut.WorkingDirectory = strProgramPathMS10
-                MSObjectShortCut.Description = "ODOTv8istd " & StrProgramNameMS10
+                MSObjectShortCut.Description = "ODOTv8istd " & strProgramNameMS10
                 MSObjectShortCut.Arguments = (" -wsODOTV8istd=1")
                 MSObjectShortCut.save()
             End If
@@ -713,7 +713,7 @@ Partial Public Class frmConfig
         ElseIf binPowerGEOPAKSS4 = True Then
             strODOTclientConfigFilePath = strWSPathPG4 & "\Standards\" & "z_NORVERIO_redirect.cfg"
         ElseIf binPowerGEOPAKSS10 = True Then
-            strODOTclientConfigFilePath = strWsPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg"
+            strODOTclientConfigFilePath = strWSPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg"
         ElseIf binBentleyNavigator5 = True Then
             strODOTclientConfigFilePath = strWSPathNAV5 & "\Standards\" & "z_NORVERIO_redirect.cfg"
         ElseIf binBentleyView3 = True Then
@@ -858,8 +858,8 @@ Partial Public Class frmConfig
 
         End If
         If binPowerGEOPAKSS10 = True Then
-            If strODOTclientConfigFilePath <> strWsPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg" Then
-                My.Computer.FileSystem.CopyFile(strODOTclientConfigFilePath, strWsPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg")
+            If strODOTclientConfigFilePath <> strWSPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg" Then
+                My.Computer.FileSystem.CopyFile(strODOTclientConfigFilePath, strWSPathPG10 & "\Standards\" & "z_NORVERIO_redirect.cfg")
             End If
         End If
 

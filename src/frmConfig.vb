@@ -98,7 +98,7 @@ Partial Public Class frmConfig
 
                 strValueName4 = "DisplayProductName"
                 objRegistry.GetStringValue _
-                (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName4, StrProgramNameMS10)
+                (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName4, strProgramNameMS10)
 
             ElseIf (objItem1 = "Power GEOPAK V8i (SELECTseries 2)") Then
                 strValueName1 = "DisplayIcon"
@@ -151,7 +151,7 @@ Partial Public Class frmConfig
                 (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName1, strPathPG10)
                 strValueName2 = "WorkspacePath"
                 objRegistry.GetStringValue _
-                (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName2, strWsPathPG10)
+                (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName2, strWSPathPG10)
                 strValueName3 = "ProgramPath"
                 objRegistry.GetStringValue _
                 (HKEY_LOCAL_MACHINE, strKeyPath & "\" & objItem, strValueName3, strProgramPathPG10)
@@ -368,9 +368,9 @@ NOKEY1: On Error GoTo 0
 
         If binMicroStationSS10 Then
             If Software1 = "" Then
-                Software1 = StrProgramNameMS10
+                Software1 = strProgramNameMS10
             Else
-                Software1 &= ", " & StrProgramNameMS10
+                Software1 &= ", " & strProgramNameMS10
             End If
         End If
 
