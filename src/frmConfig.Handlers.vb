@@ -3,20 +3,20 @@ Partial Public Class frmConfig
 
     Private Sub btnGetODOTcadd_Click(sender As System.Object, e As System.EventArgs) Handles btnGetODOTcadd.Click
         'search for ODOTCADD in user defined directory
-        Dim binBrowse As Boolean = getODOTcadd()
+        getODOTcadd()
     End Sub
     Private Sub btnODOTUSER_Click(sender As System.Object, e As System.EventArgs) Handles btnODOTUSER.Click
         'Search for ODOTcadd_USER in user defined directory
-        Dim binBrowse As Boolean = getNORVERIO_USER()
+        getNORVERIO_USER()
     End Sub
     Private Sub btnPCF_Click(sender As System.Object, e As System.EventArgs) Handles btnPCF.Click
-        Dim binBrowse As Boolean = getPCF()
+        getPCF()
     End Sub
     Private Sub btnODOTstd_Click(sender As System.Object, e As System.EventArgs) Handles btnODOTstd.Click
-        Dim binBrowse As Boolean = getODOTstd()
+        getODOTstd()
     End Sub
     Private Sub btnHOMEv8i_Click(sender As System.Object, e As System.EventArgs) Handles btnHOMEv8i.Click
-        Dim binBrowse As Boolean = getHOMEV8i()
+        getHOMEV8i()
     End Sub
     ''' <summary>
     ''' CheckedChanged fires when a button is unchecked as well as checked. The clearing and

@@ -5,7 +5,7 @@ Partial Public Class frmConfig
     ''' This runs once as the form loads. It finds installed products in the registry, confirms each
     ''' on disk, fills the two labels, sets default options and records an analytics event.
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmConfig_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim MSPath As String
 
         lblSoftware1.Text = ""
