@@ -55,7 +55,6 @@ Module UA
         On Error GoTo lbl_Error
         Dim asAnsI As New System.Text.ASCIIEncoding
         Dim hmac1 As New System.Security.Cryptography.HMACSHA1
-        Dim matches As Boolean
         Dim temp As String
         temp = Replace(keyString, "-", "+")
         temp = Replace(temp, "_", "/")
@@ -160,7 +159,6 @@ lbl_Error:
     End Function
     Public Function GAnalyticsCheck() As Boolean
 
-        Dim myAnalytic As New cUAMeasure
         Dim bolGET As Boolean = False
 
         ' Users in this domain are opted in without a prompt, and the record is rewritten on every
